@@ -66,7 +66,7 @@ Public Class Frmプリント範囲
             End With
         Next
 
-        '使う項目だけを mintPosY の位置に出す（年月の名称は lbl年月）
+        '使う項目だけを mintPosY の位置に出す（年月の名称は lbl年月）。Tab は上から順に進む
         For intI As Integer = 1 To 28
             If txt項目(intI, 0) Is Nothing Then Continue For
             With gudt項目Data(intI)
@@ -76,12 +76,15 @@ Public Class Frmプリント範囲
                 lblName.Visible = .mintFlag = 1
                 txt項目(intI, 0).SetBounds(120, .mintPosY, 120, 20)
                 txt項目(intI, 0).Visible = .mintFlag = 1
+                txt項目(intI, 0).TabIndex = .mintPosY * 2
+                txt項目(intI, 1).TabIndex = .mintPosY * 2 + 1
                 txt項目(intI, 1).SetBounds(250, .mintPosY, 120, 20)
                 txt項目(intI, 1).Visible = .mintFlag = 1 AndAlso .mintToTxtFlag = 1
                 Controls.AddRange(New Control() {lblName, txt項目(intI, 0), txt項目(intI, 1)})
             End With
         Next
         btn印刷.SetBounds(290, gudt項目Data.Max(Function(udt) udt.mintPosY) + 40, 80, 28)
+        btn印刷.TabIndex = btn印刷.Top * 2
         Controls.Add(btn印刷)
         ClientSize = New Size(390, btn印刷.Bottom + 12)
     End Sub

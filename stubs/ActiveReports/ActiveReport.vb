@@ -88,7 +88,7 @@ Public Class ActiveReport
         Dim lstHeader As List(Of GroupHeader) = Sections.OfType(Of GroupHeader).ToList
         ' Footers stand innermost first in the layout; reversed, footer n closes header n.
         Dim lstFooter As List(Of GroupFooter) = Sections.OfType(Of GroupFooter).Reverse.ToList
-        Dim objLast(lstHeader.Count) As Object
+        Dim objLast(lstHeader.Count - 1) As Object
         Dim intOpen As Integer = 0
         Dim intGroup As Integer
 
