@@ -13,8 +13,8 @@ Public Class ActiveReport
 
     ''' <summary>Stands for the page count until all pages are known.</summary>
     Private Const mstrTotalPage As String = ChrW(1)
-    ''' <summary>The page's height less its margins, in inches.</summary>
-    Private msngPageHeight As Single
+    ''' <summary>The page's height less its margins and the page footer, in inches.</summary>
+    Private msngBodyHeight As Single
     ''' <summary>How far down the current page is filled, in inches.</summary>
     Private msngY As Single
 
@@ -74,7 +74,8 @@ Public Class ActiveReport
 
         Dim xmlPage As XmlElement = CType(xmlLayout.SelectSingleNode("//PageSettings"), XmlElement)
         Dim strPaper As String = If(xmlPage.GetAttribute("Orientation") = "2", "PaperWidth", "PaperHeight")
-        msngPageHeight = FncInch(xmlPage, strPaper) - FncInch(xmlPage, "TopMargin") - FncInch(xmlPage, "BottomMargin")
+        msngBodyHeight = FncInch(xmlPage, strPaper) - FncInch(xmlPage, "TopMargin") - FncInch(xmlPage, "BottomMargin") -
+            Sections.OfType(Of PageFooter).Sum(Function(ftr) ftr.Height)
     End Sub
 
     ''' <summary>
@@ -159,12 +160,9 @@ Public Class ActiveReport
         sec.subFormat()
         If Not sec.Visible Then Exit Sub
 
-        If Not (TypeOf sec Is PageHeader OrElse TypeOf sec Is PageFooter) Then
-            Dim sngFooter As Single = Sections.OfType(Of PageFooter).Sum(Function(ftr) ftr.Height)
-            If msngY + sec.Height > msngPageHeight - sngFooter Then
-                subPage_End()
-                subPage_Start()
-            End If
+        If Not (TypeOf sec Is PageHeader OrElse TypeOf sec Is PageFooter) AndAlso msngY + sec.Height > msngBodyHeight Then
+            subPage_End()
+            subPage_Start()
         End If
         msngY = msngY + sec.Height
 
