@@ -17,6 +17,8 @@ Public Class ActiveReport
     Private msngBodyHeight As Single
     ''' <summary>How far down the current page is filled, in inches.</summary>
     Private msngY As Single
+    ''' <summary>The layout's SubTotal TextBoxes, gathered once when it loads.</summary>
+    Private ReadOnly mlstSubTotal As New List(Of TextBox)
 
     Public Class FetchEventArgs
         Inherits EventArgs
@@ -68,6 +70,7 @@ Public Class ActiveReport
                 ctl.Width = FncInch(xmlCtl, "Width")
                 ctl.Height = FncInch(xmlCtl, "Height")
                 sec.Controls.Add(ctl)
+                If TypeOf ctl Is TextBox AndAlso CType(ctl, TextBox).SummaryType = SummaryType.SubTotal Then mlstSubTotal.Add(CType(ctl, TextBox))
             Next
             Sections.Add(sec)
         Next
@@ -89,6 +92,7 @@ Public Class ActiveReport
         Dim lstHeader As List(Of GroupHeader) = Sections.OfType(Of GroupHeader).ToList
         ' Footers stand innermost first in the layout; reversed, footer n closes header n.
         Dim lstFooter As List(Of GroupFooter) = Sections.OfType(Of GroupFooter).Reverse.ToList
+        Dim dtl As Detail = Sections.OfType(Of Detail).First
         Dim objLast(lstHeader.Count - 1) As Object
         Dim intOpen As Integer = 0
         Dim intGroup As Integer
@@ -114,7 +118,7 @@ Public Class ActiveReport
             intOpen = lstHeader.Count
 
             subSummary_Add()
-            subSection_Print(Sections.OfType(Of Detail).First)
+            subSection_Print(dtl)
         Loop
         For intN As Integer = intOpen - 1 To 0 Step -1
             subSection_Print(lstFooter(intN))
@@ -207,7 +211,7 @@ Public Class ActiveReport
     End Function
 
     Private Sub subSummary_Reset(ByVal strGroup As String)
-        For Each txt As TextBox In Sections.SelectMany(Function(sec) sec.Controls).OfType(Of TextBox)
+        For Each txt As TextBox In mlstSubTotal
             If txt.SummaryGroup = strGroup Then txt.mdecSum = 0
         Next
     End Sub
@@ -215,9 +219,8 @@ Public Class ActiveReport
     ''' <summary>Adds the row's values, formatted numbers such as "-1,234", to each SubTotal; a blank adds nothing.</summary>
     Private Sub subSummary_Add()
         Dim decValue As Decimal
-        For Each txt As TextBox In Sections.SelectMany(Function(sec) sec.Controls).OfType(Of TextBox)
-            If txt.SummaryType = SummaryType.SubTotal AndAlso
-                Decimal.TryParse(Convert.ToString(Fields(txt.DataField).Value), NumberStyles.Number, CultureInfo.CurrentCulture, decValue) Then
+        For Each txt As TextBox In mlstSubTotal
+            If Decimal.TryParse(Convert.ToString(Fields(txt.DataField).Value), NumberStyles.Number, CultureInfo.CurrentCulture, decValue) Then
                 txt.mdecSum = txt.mdecSum + decValue
             End If
         Next
