@@ -790,7 +790,7 @@ Public Class RptMT0409_Out
                             dtbTitle.Rows.Add(dtbNewRow)
                         End If
 
-                        If .gudt項目Data(ii).mintFlag = 10 Or .gudt項目Data(ii).mintFlag = 10 Then
+                        If .gudt項目Data(ii).mintFlag = 10 Or .gudt項目Data(ii).mintFlag = 11 Then
                             intJ = intJ + 1
                             dtbNewRow = dtbTitle.NewRow()
                             dtbNewRow("POSY") = .gudt項目Data(ii).mintPosY

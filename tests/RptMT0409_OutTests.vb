@@ -69,6 +69,11 @@ Public Class RptMT0409_OutTests
         Assert.Matches("^\s+年月\s+202612$", strLines(intTop + 3))
         Assert.Matches("^\s+日付\s+20261201\s+から\s+20261205$", strLines(intTop + 4))
         Assert.Matches("^振替日\s+区分\s+移動元/先\s+伝票番号\s+行\s+部門\s+JANコード\s+商品名\s+メーカー\s+数量\s+原単価\s+原価金額\s+売単価\s+売価金額$", strLines(intTop + 5))
+
+        ' Flag 11 (free selection) puts 自由選択 in the store's place.
+        strLines = FncPrint(Sub() gFrmプリント範囲.gudt項目Data(1).mintFlag = 11)
+        intTop = FncFind(strLines, "^店舗\s+101\s+渋谷店$")
+        Assert.Matches("^\s+店舗\s+自由選択\s+店舗区分  全店$", strLines(intTop + 1))
     End Sub
 
     <Fact>
