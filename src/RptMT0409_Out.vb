@@ -275,7 +275,7 @@ Public Class RptMT0409_Out
         Me.Line = CType(Me.GrpFDENP.Controls(3), DataDynamics.ActiveReports.Line)
     End Sub
 
-    Private Sub RptMt0408_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub RptMT0409_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
 
     '*** 機能説明 *****************************************************************
     '   １．処理概要：各セクションの初期化処理を行う
@@ -394,7 +394,7 @@ Public Class RptMT0409_Out
     ''' DataInitialize and sets EOF to False. The call after the last row sets EOF to True, which
     ''' ends the report.
     ''' </summary>
-    Private Sub RptMt0408_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptMT0409_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         Dim ii As Integer = gDBTableM.Columns.Count
         Dim j As Integer
         Dim strObj As Object()
