@@ -14,7 +14,7 @@ Public Class RptMT0409_Out
     ''' Line counter within a slip, used only to alternate detail colours. FetchData sets it to 0
     ''' when the slip changes and GrpFDENP_Format sets it to 1.
     ''' </summary>
-    Private i As Integer = 1
+    Private mintLineCount As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -437,10 +437,10 @@ Public Class RptMT0409_Out
                 Me.lblDENP.Visible = True
                 '行
                 Me.lblLINE.Visible = True
-                ' GrpFDENP_Format sets i to 1. Whichever of the two assignments runs last before
-                ' the next Detail_Format decides the first line's colour: 0 gives WhiteSmoke, 1
-                ' gives White.
-                i = 0
+                ' GrpFDENP_Format sets mintLineCount to 1. Whichever of the two assignments runs
+                ' last before the next Detail_Format decides the first line's colour: 0 gives
+                ' WhiteSmoke, 1 gives White.
+                mintLineCount = 0
             Else
                 '伝票番号
                 Me.lblDENP.Visible = False
@@ -561,14 +561,14 @@ Public Class RptMT0409_Out
     Private Sub Detail_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Detail.Format
         'ブックマーク追加
         Detail.AddBookmark("(店舗：" & lblTENPO.Text & ")" & lblTENPONM.Text & "\(振替日：" & lblS_DATE.Text & ")\(区分：" & lblKUBN.Text & ")\(伝票番号：" & lblDENP.Text & ")")
-        ' Within a slip the lines alternate, starting from the value of i. Starting at 1 gives
-        ' White, WhiteSmoke, White, and so on.
-        If i Mod 2 = 0 Then
+        ' Within a slip the lines alternate, starting from the value of mintLineCount. Starting at
+        ' 1 gives White, WhiteSmoke, White, and so on.
+        If mintLineCount Mod 2 = 0 Then
             Detail.BackColor = Color.WhiteSmoke
         Else
             Detail.BackColor = Color.White
         End If
-        i = i + 1
+        mintLineCount = mintLineCount + 1
     End Sub
 
     ''' <summary>
@@ -578,7 +578,7 @@ Public Class RptMT0409_Out
     Private Sub GrpFDENP_Format(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GrpFDENP.Format
         Me.lblDENP.Visible = True
         Me.lblLINE.Visible = True
-        Me.i = 1
+        Me.mintLineCount = 1
     End Sub
 
 #Region "Privateサブ"
