@@ -395,19 +395,6 @@ Public Class RptMT0409_Out
     ''' ends the report.
     ''' </summary>
     Private Sub RptMT0409_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
-        Dim ii As Integer = gDBTableM.Columns.Count
-        Dim j As Integer
-        Dim strObj As Object()
-        Dim intObj As Object()
-        Dim EosObj As Object()
-
-        strObj = New Object(0) {}
-        intObj = New Object(0) {}
-        EosObj = New Object(1) {}
-
-        '全て条件クリア
-        j = 0
-
         '明細件数の数を越える時
         If mintI > (mintDitailMax - 1) Then
             eArgs.EOF = True
