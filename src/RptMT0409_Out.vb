@@ -7,7 +7,7 @@ Public Class RptMT0409_Out
 #Region "グローバル変数"
     ''' <summary>
     ''' Index of the next gDBTableM row for FetchData. It starts at 0, rises by one per fetched row,
-    ''' and ends the data once it passes mintDitailMax - 1.
+    ''' and ends the data once it passes mintDetailMax - 1.
     ''' </summary>
     Private mintI As Integer = 0
     ''' <summary>
@@ -22,7 +22,7 @@ Public Class RptMT0409_Out
     ''' called. Rows added to it later are never fetched, and this count is also the progress bar
     ''' maximum.
     ''' </summary>
-    Private mintDitailMax As Integer = ModMT0409_Main.gDBTableM.Rows.Count
+    Private mintDetailMax As Integer = ModMT0409_Main.gDBTableM.Rows.Count
     Private mintMaxPage As Integer
     Private mintPage As Integer
     Private mbln1LinePrint As Boolean
@@ -386,7 +386,7 @@ Public Class RptMT0409_Out
         Fields("DATE").Value = Format(Now, "印字日時 : yyyy年MM月dd日 HH:mm:ss")
 
         ' Progress bar maximum. FetchData raises mcntFPintPbar(1) toward it one row at a time.
-        gcntFP.mcntFPintPbar(0) = mintDitailMax
+        gcntFP.mcntFPintPbar(0) = mintDetailMax
     End Sub
 
     ''' <summary>
@@ -396,7 +396,7 @@ Public Class RptMT0409_Out
     ''' </summary>
     Private Sub RptMT0409_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         '明細件数の数を越える時
-        If mintI > (mintDitailMax - 1) Then
+        If mintI > (mintDetailMax - 1) Then
             eArgs.EOF = True
             Exit Sub
         End If
@@ -582,7 +582,7 @@ Public Class RptMT0409_Out
         Dim strSort As String = " POSY "
         Dim i As Integer
 
-        subdtbTilet_New_Set(dtbTitle)
+        subdtbTitle_New_Set(dtbTitle)
 
         ' Starts at -1 and rises by one per row added, so afterward it holds the last row index.
         ' With no criteria it stays -1 and no slot is filled.
@@ -727,7 +727,7 @@ Public Class RptMT0409_Out
     ''' 0, so only its From value prints. Callers look this column up as "TO"; DataColumnCollection
     ''' lookup by name is case-insensitive, so that finds "To".
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
 
         dtbtitle.Clear()
         dtbtitle.Columns.Add("NAME", GetType(System.String)) '名称 
